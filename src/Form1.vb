@@ -30,7 +30,7 @@ Public Class Form1
             MsgBox("请填写在生成的名字")
         ElseIf IsNumeric(addcycle.Text) = False Then
             MsgBox("生成周期必须为数字")
-        ElseIf ListView1.Items.Count >= 3 And regsoft = False Then
+        ElseIf id = 0 And ListView1.Items.Count >= 3 And regsoft = False Then
             MsgBox("对不起，未注册用户只能增加三个任务")
         Else
             Dim sqliteHead As String
@@ -148,16 +148,18 @@ Public Class Form1
         Dim ck As New CheckReg
         While (dr.Read())
             ' Each register row overwrites regsoft, so the last row decides. With no rows, regsoft
-            ' stays False but the read-only fields and the title suffix are not applied.
+            ' stays False, and the trial marks below apply once either way.
             If ck.MacAddress(dr(0)) = True Then
                 regsoft = True
             Else
                 regsoft = False
-                addcycle.ReadOnly = True
-                addhtml2.ReadOnly = True
-                Me.Text = Me.Text + " [试用版]"
             End If
         End While
+        If regsoft = False Then
+            addcycle.ReadOnly = True
+            addhtml2.ReadOnly = True
+            Me.Text = Me.Text + " [试用版]"
+        End If
         dr.Close()
         tran.Commit()
         conn.Close()
