@@ -45,8 +45,8 @@ Public Class Form1
             Dim conn As New SQLiteConnection()
             conn.ConnectionString = "Data Source=" + Application.StartupPath + "\data.db"
             conn.Open()
+            Dim cmd As New SQLiteCommand()
             Try
-                Dim cmd As New SQLiteCommand()
                 cmd.Connection = conn
                 cmd.CommandType = CommandType.Text
                 If id = 0 Then
@@ -70,7 +70,6 @@ Public Class Form1
                 End If
                 Dim tran As DbTransaction = conn.BeginTransaction()
                 cmd.ExecuteNonQuery()
-                cmd.Dispose()
                 tran.Commit()
                 If id = "0" Then
                     MsgBox("添加任务成功")
@@ -89,8 +88,10 @@ Public Class Form1
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Return
+            Finally
+                cmd.Dispose()
+                conn.Close()
             End Try
-            conn.Close()
 
         End If
     End Sub
@@ -185,23 +186,24 @@ Public Class Form1
             Dim conn As New SQLiteConnection()
             conn.ConnectionString = "Data Source=" + Application.StartupPath + "\data.db"
             conn.Open()
+            Dim cmd As New SQLiteCommand()
             Try
-                Dim cmd As New SQLiteCommand()
                 cmd.Connection = conn
                 cmd.CommandType = CommandType.Text
                 cmd.CommandText = "delete from  config where id=@id"
                 cmd.Parameters.AddWithValue("@id", CInt(ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(0).Text))
                 Dim tran As DbTransaction = conn.BeginTransaction()
                 cmd.ExecuteNonQuery()
-                cmd.Dispose()
                 tran.Commit()
                 MsgBox("删除任务成功")
                 tasklist()
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Return
+            Finally
+                cmd.Dispose()
+                conn.Close()
             End Try
-            conn.Close()
         End If
     End Sub
 
@@ -235,9 +237,12 @@ Public Class Form1
                         Dim sFilename As String = Path.Combine(ListView1.Items(x).SubItems(6).Text, ListView1.Items(x).SubItems(1).Text)
                         Dim sFilename2 As String = Path.Combine(ListView1.Items(x).SubItems(6).Text, ListView1.Items(x).SubItems(2).Text)
                         Dim objReader As New StreamWriter(sFilename, False, System.Text.Encoding.GetEncoding("gb2312"))
-                        objReader.WriteLine(newreadstrinng)
-                        objReader.Flush()
-                        objReader.Close()
+                        Try
+                            objReader.WriteLine(newreadstrinng)
+                            objReader.Flush()
+                        Finally
+                            objReader.Close()
+                        End Try
                         objReader = Nothing
                         ' The status is set to success once the first file is written. If writing
                         ' the second file then fails, the Catch changes it to failure.
@@ -246,9 +251,12 @@ Public Class Form1
                         ' and tasklist store a single space for that case.
                         If Trim(ListView1.Items(x).SubItems(2).Text) <> "" Then
                             Dim objReader2 As New StreamWriter(sFilename2, False, System.Text.Encoding.GetEncoding("gb2312"))
-                            objReader2.WriteLine(newreadstrinng)
-                            objReader2.Flush()
-                            objReader2.Close()
+                            Try
+                                objReader2.WriteLine(newreadstrinng)
+                                objReader2.Flush()
+                            Finally
+                                objReader2.Close()
+                            End Try
                             objReader2 = Nothing
                         End If
                     Catch ex As Exception
@@ -260,8 +268,8 @@ Public Class Form1
                     Dim conn As New SQLiteConnection()
                     conn.ConnectionString = "Data Source=" + Application.StartupPath + "\data.db"
                     conn.Open()
+                    Dim cmd As New SQLiteCommand()
                     Try
-                        Dim cmd As New SQLiteCommand()
                         cmd.Connection = conn
                         cmd.CommandType = CommandType.Text
                         cmd.CommandText = "update config set lastadddate=@lastadddate,addsucceed=@addsucceed where id=@id"
@@ -270,14 +278,15 @@ Public Class Form1
                         cmd.Parameters.AddWithValue("@id", CInt(ListView1.Items(x).SubItems(0).Text))
                         Dim tran As DbTransaction = conn.BeginTransaction()
                         cmd.ExecuteNonQuery()
-                        cmd.Dispose()
                         tran.Commit()
 
                     Catch ex As Exception
                         MsgBox(ex.Message)
-                        Return
+                        Exit For
+                    Finally
+                        cmd.Dispose()
+                        conn.Close()
                     End Try
-                    conn.Close()
                     ' Updating the list here lets the next tick see the new time without reloading
                     ' from the database.
                     ListView1.Items(x).SubItems(3).Text = CStr(Date.Now)
@@ -323,9 +332,12 @@ Public Class Form1
                 Dim newreadstrinng As String = System.Text.Encoding.Default.GetString(datas)
                 Dim sFilename As String = Path.Combine(ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(6).Text, ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(1).Text)
                 Dim objReader As New StreamWriter(sFilename, False, System.Text.Encoding.GetEncoding("gb2312"))
-                objReader.WriteLine(newreadstrinng)
-                objReader.Flush()
-                objReader.Close()
+                Try
+                    objReader.WriteLine(newreadstrinng)
+                    objReader.Flush()
+                Finally
+                    objReader.Close()
+                End Try
                 objReader = Nothing
                 ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(4).Text = "成功"
                 MsgBox("测试成功")
@@ -337,8 +349,8 @@ Public Class Form1
             Dim conn As New SQLiteConnection()
             conn.ConnectionString = "Data Source=" + Application.StartupPath + "\data.db"
             conn.Open()
+            Dim cmd As New SQLiteCommand()
             Try
-                Dim cmd As New SQLiteCommand()
                 cmd.Connection = conn
                 cmd.CommandType = CommandType.Text
                 cmd.CommandText = "update config set lastadddate=@lastadddate,addsucceed=@addsucceed where id=@id"
@@ -347,14 +359,15 @@ Public Class Form1
                 cmd.Parameters.AddWithValue("@id", CInt(ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(0).Text))
                 Dim tran As DbTransaction = conn.BeginTransaction()
                 cmd.ExecuteNonQuery()
-                cmd.Dispose()
                 tran.Commit()
 
             Catch ex As Exception
                 MsgBox(ex.Message)
                 Return
+            Finally
+                cmd.Dispose()
+                conn.Close()
             End Try
-            conn.Close()
             ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(3).Text = CStr(Date.Now)
         End If
 

@@ -26,6 +26,7 @@ Public Class FormTests
     Public Sub New()
         Query("delete from config")
         Query("delete from register")
+        Query("drop trigger if exists refuse")
         Directory.CreateDirectory(folder)
         Dim probe As New TcpListener(IPAddress.Loopback, 0)
         probe.Start()
@@ -238,6 +239,18 @@ Public Class FormTests
         Assert.Empty(Directory.GetFiles(later))
         Assert.Equal("失败", Query("select addsucceed from config where url=@p0", site & "missing"))
         Assert.Equal("成功", Find(Of ListView)(f, "ListView1").Items(0).SubItems(4).Text)
+    End Sub
+
+    <Fact>
+    Public Sub TimerGoesOnAfterADatabaseUpdateFails()
+        AddTask(site & "good", folder, " ", Date.Now.AddHours(-1), 1)
+        Query("create trigger refuse before update on config begin select raise(abort, 'refused'); end")
+        Start()
+        Pump(Function() shown.Count > 0)
+        Query("drop trigger refuse")
+        Pump(Function() Query("select addsucceed from config") = "成功")
+        Assert.Contains("refused", Assert.Single(shown))
+        Assert.Equal("成功", Query("select addsucceed from config"))
     End Sub
 
     <Fact>
