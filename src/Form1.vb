@@ -33,14 +33,14 @@ Public Class Form1
         ElseIf id = 0 And ListView1.Items.Count >= 3 And regsoft = False Then
             MsgBox("对不起，未注册用户只能增加三个任务")
         Else
-            Dim sqliteHead As String
+            Dim html2 As String
             ' Unregistered copies always store a single space, so they never get a second file.
             If regsoft = False Then
-                sqliteHead = " "
+                html2 = " "
             ElseIf addhtml2.Text = "" Then
-                sqliteHead = " "
+                html2 = " "
             Else
-                sqliteHead = addhtml2.Text
+                html2 = addhtml2.Text
             End If
             Dim conn As New SQLiteConnection()
             conn.ConnectionString = "Data Source=" + Application.StartupPath + "\data.db"
@@ -54,7 +54,7 @@ Public Class Form1
                     cmd.Parameters.AddWithValue("@url", url.Text)
                     cmd.Parameters.AddWithValue("@addpath", addpath.Text)
                     cmd.Parameters.AddWithValue("@addhtml", addhtml.Text)
-                    cmd.Parameters.AddWithValue("@addhtml2", sqliteHead)
+                    cmd.Parameters.AddWithValue("@addhtml2", html2)
                     cmd.Parameters.AddWithValue("@addcycle", CDbl(addcycle.Text))
                     ' A new task starts its clock now, so its first scheduled run is one full
                     ' interval after it is added.
@@ -99,7 +99,7 @@ Public Class Form1
         ' The list is rebuilt from the database, and it is what the timer and the menu handlers
         ' read.
         ListView1.Items.Clear()
-        Dim addhtml2 As String
+        Dim html2 As String
         Dim conn As New SQLiteConnection()
         conn.ConnectionString = "Data Source=" + Application.StartupPath + "\data.db"
         conn.Open()
@@ -116,9 +116,9 @@ Public Class Form1
             ' The subitem positions used throughout the form follow the column order of select *
             ' on config. Handlers read 5 as the address, 6 as the folder, 1 and 2 as the file
             ' names, 3 as the last run time, 4 as the result and 7 as the interval.
-            addhtml2 = IIf(dr(2) Is DBNull.Value, " ", dr(2))
+            html2 = IIf(dr(2) Is DBNull.Value, " ", dr(2))
             item = ListView1.Items.Add(dr(0))
-            item.SubItems.AddRange(New String() {CStr(dr(1)), addhtml2, CStr(dr(3)), CStr(dr(4)), CStr(dr(5)), CStr(dr(6)), CStr(dr(7))})
+            item.SubItems.AddRange(New String() {CStr(dr(1)), html2, CStr(dr(3)), CStr(dr(4)), CStr(dr(5)), CStr(dr(6)), CStr(dr(7))})
         End While
         dr.Close()
         tran.Commit()
@@ -212,52 +212,52 @@ Public Class Form1
         ' pump messages, so this stops a second tick from starting partway through the loop.
         Timer1.Enabled = False
         If ListView1.Items.Count > 0 Then
-            Dim lastastaradddate As Date
+            Dim lastadddate As Date
             Dim cycle As Integer
             Dim newdate As Date
             For x As Integer = 0 To ListView1.Items.Count - 1
                 ' The last run time and the interval are read back from the list text, not from
                 ' the database. The time is parsed with the current culture, the same culture
                 ' CStr(Date.Now) used to write it.
-                lastastaradddate = ListView1.Items(x).SubItems(3).Text
+                lastadddate = ListView1.Items(x).SubItems(3).Text
                 ' The interval was stored with CDbl, so a value such as 2.5 is rounded to an
                 ' Integer here.
                 cycle = ListView1.Items(x).SubItems(7).Text
                 ' A task is due once its last run time plus its interval in seconds has passed.
                 ' For example, a last run of 10:00:00 with a 120-second interval makes it due at
                 ' 10:02:00, and it runs on the first one-second tick after that.
-                newdate = DateAdd(DateInterval.Second, cycle, lastastaradddate)
+                newdate = DateAdd(DateInterval.Second, cycle, lastadddate)
                 If DateTime.Compare(newdate, DateTime.Now) < 0 Then
                     Try
                         Dim datas As Byte() = client.DownloadData(ListView1.Items(x).SubItems(5).Text)
                         ' The page bytes are decoded with the system default code page and then
                         ' written out as GB2312. Characters that GB2312 cannot hold do not come
                         ' through unchanged.
-                        Dim newreadstrinng As String = System.Text.Encoding.Default.GetString(datas)
+                        Dim newreadstring As String = System.Text.Encoding.Default.GetString(datas)
                         Dim sFilename As String = Path.Combine(ListView1.Items(x).SubItems(6).Text, ListView1.Items(x).SubItems(1).Text)
                         Dim sFilename2 As String = Path.Combine(ListView1.Items(x).SubItems(6).Text, ListView1.Items(x).SubItems(2).Text)
-                        Dim objReader As New StreamWriter(sFilename, False, System.Text.Encoding.GetEncoding("gb2312"))
+                        Dim objWriter As New StreamWriter(sFilename, False, System.Text.Encoding.GetEncoding("gb2312"))
                         Try
-                            objReader.WriteLine(newreadstrinng)
-                            objReader.Flush()
+                            objWriter.WriteLine(newreadstring)
+                            objWriter.Flush()
                         Finally
-                            objReader.Close()
+                            objWriter.Close()
                         End Try
-                        objReader = Nothing
+                        objWriter = Nothing
                         ' The status is set to success once the first file is written. If writing
                         ' the second file then fails, the Catch changes it to failure.
                         ListView1.Items(x).SubItems(4).Text = "成功"
                         ' A blank or single-space second name means there is no second file. Save
                         ' and tasklist store a single space for that case.
                         If Trim(ListView1.Items(x).SubItems(2).Text) <> "" Then
-                            Dim objReader2 As New StreamWriter(sFilename2, False, System.Text.Encoding.GetEncoding("gb2312"))
+                            Dim objWriter2 As New StreamWriter(sFilename2, False, System.Text.Encoding.GetEncoding("gb2312"))
                             Try
-                                objReader2.WriteLine(newreadstrinng)
-                                objReader2.Flush()
+                                objWriter2.WriteLine(newreadstring)
+                                objWriter2.Flush()
                             Finally
-                                objReader2.Close()
+                                objWriter2.Close()
                             End Try
-                            objReader2 = Nothing
+                            objWriter2 = Nothing
                         End If
                     Catch ex As Exception
                         ListView1.Items(x).SubItems(4).Text = "失败"
@@ -324,21 +324,21 @@ Public Class Form1
     ''' </summary>
     Private Sub 测试ToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles 测试ToolStripMenuItem.Click
         If ListView1.SelectedItems.Count > 0 Then
-            Dim lastastaradddate As Date = ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(3).Text
+            Dim lastadddate As Date = ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(3).Text
             Dim cycle As Integer = ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(7).Text
-            Dim newdate As Date = DateAdd(DateInterval.Second, cycle, lastastaradddate)
+            Dim newdate As Date = DateAdd(DateInterval.Second, cycle, lastadddate)
             Try
                 Dim datas As Byte() = client.DownloadData(ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(5).Text)
-                Dim newreadstrinng As String = System.Text.Encoding.Default.GetString(datas)
+                Dim newreadstring As String = System.Text.Encoding.Default.GetString(datas)
                 Dim sFilename As String = Path.Combine(ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(6).Text, ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(1).Text)
-                Dim objReader As New StreamWriter(sFilename, False, System.Text.Encoding.GetEncoding("gb2312"))
+                Dim objWriter As New StreamWriter(sFilename, False, System.Text.Encoding.GetEncoding("gb2312"))
                 Try
-                    objReader.WriteLine(newreadstrinng)
-                    objReader.Flush()
+                    objWriter.WriteLine(newreadstring)
+                    objWriter.Flush()
                 Finally
-                    objReader.Close()
+                    objWriter.Close()
                 End Try
-                objReader = Nothing
+                objWriter = Nothing
                 ListView1.Items(ListView1.SelectedItems(0).Index).SubItems(4).Text = "成功"
                 MsgBox("测试成功")
             Catch ex As Exception
