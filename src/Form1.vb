@@ -71,12 +71,12 @@ Public Class Form1
                 Dim tran As DbTransaction = conn.BeginTransaction()
                 cmd.ExecuteNonQuery()
                 tran.Commit()
-                If id = "0" Then
+                If id = 0 Then
                     MsgBox("添加任务成功")
                 Else
                     MsgBox("修改任务成功")
                     ' Resetting to 0 ends edit mode, so the next save inserts again.
-                    id = "0"
+                    id = 0
                 End If
 
                 tasklist()
@@ -111,7 +111,6 @@ Public Class Form1
         Dim tran As DbTransaction = conn.BeginTransaction()
         cmd.ExecuteNonQuery()
         Dim dr As SQLiteDataReader = cmd.ExecuteReader()
-        Dim i As Integer = 0
         While (dr.Read())
             ' The subitem positions used throughout the form follow the column order of select *
             ' on config. Handlers read 5 as the address, 6 as the folder, 1 and 2 as the file
@@ -145,7 +144,6 @@ Public Class Form1
         Dim tran As DbTransaction = conn.BeginTransaction()
         cmd.ExecuteNonQuery()
         Dim dr As SQLiteDataReader = cmd.ExecuteReader()
-        Dim i As Integer = 0
         Dim ck As New CheckReg
         While (dr.Read())
             ' Each register row overwrites regsoft, so the last row decides. With no rows, regsoft
